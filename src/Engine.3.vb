@@ -2,7 +2,6 @@ Imports Microsoft.Win32
 Partial Public Class Engine
 
     Private xlApp As Object
-    Const lenPhotoCommon As Integer = 12, lenCalendar As Integer = 11
     Public Sub subTheEnd()
         FileCountOffset = -2
         UpdateForm()

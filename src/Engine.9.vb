@@ -1,7 +1,5 @@
 Partial Public Class Engine
 
-    Const lenPhotoCommon As Integer = 12
-
     Public Sub HighlightRows(strRange, intIndent)
 
         xlApp.activesheet.range(strRange).Font.Bold = True

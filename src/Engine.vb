@@ -1,3 +1,5 @@
+Public Delegate Sub ProgressChangedEventHandler(ByVal sender As Engine)
+
 Partial Public Class Engine
 
     Dim myIsBusy As Boolean = False

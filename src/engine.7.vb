@@ -1,7 +1,5 @@
 Partial Public Class Engine
 
-    Private Const lenPhotoCommon% = 12
-
     Private startCommunicationBody&
     Private startstart2&
 
