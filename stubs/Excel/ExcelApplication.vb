@@ -3,7 +3,7 @@
 <Runtime.InteropServices.ProgId("Excel.Application")>
 Public Class ExcelApplication
 
-    ' Excel serves one call at a time: every member that reads or writes cells takes this lock.
+    ' Excel serves one call at a time: every member that reads or writes cells or widths takes this lock.
     Friend Shared ReadOnly CellLock As New Object
 
     Public ReadOnly Version As String = "16.0"

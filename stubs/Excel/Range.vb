@@ -83,12 +83,16 @@ Public Class Range
 
     Public Property ColumnWidth As Double
         Get
-            Return If(Sheet.Widths.ContainsKey(Column1), Sheet.Widths(Column1), 8.43)
+            SyncLock ExcelApplication.CellLock
+                Return If(Sheet.Widths.ContainsKey(Column1), Sheet.Widths(Column1), 8.43)
+            End SyncLock
         End Get
         Set(value As Double)
-            For column = Column1 To Column2
-                Sheet.Widths(column) = value
-            Next
+            SyncLock ExcelApplication.CellLock
+                For column = Column1 To Column2
+                    Sheet.Widths(column) = value
+                Next
+            End SyncLock
         End Set
     End Property
 

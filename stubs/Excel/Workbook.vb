@@ -57,7 +57,8 @@ Public Class Workbook
             For Each sheet In SheetList
                 lines.Add("[" & sheet.Name & "]")
                 For row = 1 To sheet.LastRow
-                    Dim values = Enumerable.Range(1, sheet.LastColumn(row)).Select(Function(column) AsText(sheet.Cell(row, column)))
+                    Dim current = row
+                    Dim values = Enumerable.Range(1, sheet.LastColumn(row)).Select(Function(column) AsText(sheet.Cell(current, column)))
                     lines.Add(row & vbTab & String.Join(vbTab, values))
                 Next
             Next
