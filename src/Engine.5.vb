@@ -322,7 +322,7 @@ Partial Public Class Engine
             ' Values kept in ToAddLong overwrite column H for their own row, replacing what
             ' ToAddInt wrote there.
             If ToAddLongUsed Then
-                For r = 1 To ToAddMaxRows
+                For r = 0 To ToAddMaxRows
                     If ToAddLong(r, 0) <> 0 Then
                         xlApp.range("H" & lngRowActual + r).value = ToAddLong(r, 0)
                     End If
