@@ -5,7 +5,7 @@ Imports Xunit
 ' The program's jobs, each run as a user runs it: PelvoBex.exe under Mono, on the X display from
 ' the environment, in a new working directory; the Excel stand-in saves the workbook as Book1.txt.
 Public Class RunTests
-    Private Shared ReadOnly BigTree As New Lazy(Of String)(Function() MakeTree(Enumerable.Range(1, 15000).Select(Function(n) $"d{n \ 500}/f{n}.txt").ToArray()))
+    Private Shared ReadOnly BigTree As New Lazy(Of String)(Function() MakeTree(Enumerable.Range(1, 20000).Select(Function(n) $"d{n \ 500}/f{n}.txt").ToArray()))
 
     <Fact>
     Sub CataloguesFoldersAndFilesInTheEnginesOrder()
@@ -76,7 +76,7 @@ Public Class RunTests
                                                                 WaitForWindow(program)
                                                                 Tool("xdotool", "search --name ^PelvoBex$ key --window %@ Escape")
                                                             End Sub)
-        Assert.InRange(Rows(book("Catalogue")).Count(Function(row) row.ElementAtOrDefault(3) = ".txt"), 0, 14999)
+        Assert.InRange(Rows(book("Catalogue")).Count(Function(row) row.ElementAtOrDefault(3) = ".txt"), 0, 19999)
     End Sub
 
     <Fact>
@@ -87,7 +87,7 @@ Public Class RunTests
                                                                     Tool("wmctrl", "-c PelvoBex")
                                                                 Loop
                                                             End Sub)
-        Assert.InRange(Rows(book("Catalogue")).Count(Function(row) row.ElementAtOrDefault(3) = ".txt"), 0, 14999)
+        Assert.InRange(Rows(book("Catalogue")).Count(Function(row) row.ElementAtOrDefault(3) = ".txt"), 0, 19999)
     End Sub
 
     ' The folder's own row has indent 0, so it goes with the blank trailing rows.
@@ -129,11 +129,11 @@ Public Class RunTests
         Return sheet.Where(Function(row) row.Key > 4).OrderBy(Function(row) row.Key).Select(Function(row) row.Value).ToArray()
     End Function
 
-    ' Waits for the window, then half a second more, so the run is under way.
+    ' Waits for the window, then a fifth of a second more, so the run is under way.
     Private Shared Sub WaitForWindow(program As Process)
         Do Until Tool("xdotool", "search --name ^PelvoBex$") <> "" OrElse program.WaitForExit(100)
         Loop
-        Thread.Sleep(500)
+        Thread.Sleep(200)
     End Sub
 
     Private Shared Function Tool(name As String, arguments As String) As String
