@@ -47,11 +47,11 @@ Public Class ExcelApplication
         End Set
     End Property
 
-    Public Function Rows(Optional index As Object = Nothing) As Range
+    Public Function Rows(index As Object) As Range
         Return ActiveSheet.Rows(index)
     End Function
 
-    Public Function Columns(Optional index As Object = Nothing) As Range
+    Public Function Columns(index As Object) As Range
         Return ActiveSheet.Columns(index)
     End Function
 

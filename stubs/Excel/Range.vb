@@ -1,7 +1,7 @@
-Imports System.Text.RegularExpressions
-
 ' A stand-in for Microsoft Excel, used where Excel can't run: a block of cells on a sheet, from
 ' Row1, Column1 to Row2, Column2.
+Imports System.Text.RegularExpressions
+
 Public Class Range
     Inherits Formatting
     Implements IEnumerable

@@ -1,7 +1,7 @@
+' A stand-in for Microsoft Excel, used where Excel can't run: the workbook and its list of sheets.
 Imports System.Globalization
 Imports System.IO
 
-' A stand-in for Microsoft Excel, used where Excel can't run: the workbook and its list of sheets.
 Public Class Workbooks
     Private ReadOnly App As ExcelApplication
 

@@ -1,7 +1,7 @@
-Imports System.Text.RegularExpressions
-
 ' A stand-in for Microsoft Excel, used where Excel can't run: a sheet holding cell values by row
 ' and column.
+Imports System.Text.RegularExpressions
+
 Public Class Worksheet
     Friend Const MaxRows As Integer = 1048576, MaxColumns As Integer = 16384
 
@@ -54,14 +54,12 @@ Public Class Worksheet
         Return letters.ToUpperInvariant().Aggregate(0, Function(number, letter) number * 26 + AscW(letter) - 64)
     End Function
 
-    Public Function Rows(Optional index As Object = Nothing) As Range
-        If index Is Nothing Then Return New Range(Me, 1, 1, MaxRows, MaxColumns)
+    Public Function Rows(index As Object) As Range
         If IsNumeric(index) Then Return New Range(Me, CInt(index), 1, CInt(index), MaxColumns)
         Return Range(index)
     End Function
 
-    Public Function Columns(Optional index As Object = Nothing) As Range
-        If index Is Nothing Then Return New Range(Me, 1, 1, MaxRows, MaxColumns)
+    Public Function Columns(index As Object) As Range
         If IsNumeric(index) Then Return New Range(Me, 1, CInt(index), MaxRows, CInt(index))
         Return Range(index)
     End Function
