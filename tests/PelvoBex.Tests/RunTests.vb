@@ -120,6 +120,7 @@ Public Class RunTests
         Return root
     End Function
 
+    ' Mono splits a process's arguments as a shell does: single quotes keep spaces and backslashes.
     Private Shared Function Quote(argument As String) As String
         Return "'" & argument & "'"
     End Function
