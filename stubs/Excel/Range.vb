@@ -23,10 +23,11 @@ Public Class Range
             End SyncLock
         End Get
         Set(value As Object)
+            Dim block = TryCast(value, Array)
             SyncLock ExcelApplication.CellLock
                 For row = Row1 To Row2
                     For column = Column1 To Column2
-                        Sheet.Cell(row, column) = If(TypeOf value Is Array, CType(value, Array).GetValue(row - Row1, column - Column1), value)
+                        Sheet.Cell(row, column) = If(block Is Nothing, value, block.GetValue(row - Row1, column - Column1))
                     Next
                 Next
             End SyncLock
@@ -70,12 +71,12 @@ Public Class Range
         SyncLock ExcelApplication.CellLock
             For column = Column1 To Column2
                 Dim first = Sheet.Cell(Row1, column)
+                Dim isFormula = TypeOf first Is String AndAlso CStr(first).StartsWith("=")
                 For row = Row1 + 1 To Row2
                     Dim offset = row - Row1
-                    Sheet.Cell(row, column) = If(TypeOf first Is String AndAlso CStr(first).StartsWith("="),
+                    Sheet.Cell(row, column) = If(Not isFormula, first,
                         Regex.Replace(CStr(first), "(?<![A-Za-z0-9_$])(\$?[A-Za-z]{1,3})(\$?)(\d+)(?![A-Za-z0-9_(])",
-                            Function(m) m.Groups(1).Value & m.Groups(2).Value & If(m.Groups(2).Value = "$", m.Groups(3).Value, CStr(CInt(m.Groups(3).Value) + offset))),
-                        first)
+                            Function(m) m.Groups(1).Value & m.Groups(2).Value & If(m.Groups(2).Value = "$", m.Groups(3).Value, CStr(CInt(m.Groups(3).Value) + offset))))
                 Next
             Next
         End SyncLock
