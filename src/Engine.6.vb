@@ -8,6 +8,8 @@ Partial Public Class Engine
     Public Sub EndFormatting()
         CurrentPath = "Formatting spreadsheet - 01/14"
         RaiseEvent ProgressChanged(Me)
+        ' Taken before the flag is cleared, so a cancelled or closed run is titled as partial.
+        Dim blnPartial As Boolean = myShouldCancel
         myIsBusy = False
         myShouldCancel = False
         xlApp.DisplayAlerts = False
@@ -84,7 +86,7 @@ Partial Public Class Engine
         CurrentPath = "Formatting spreadsheet - 04/14"
         RaiseEvent ProgressChanged(Me)
         With xlApp.Range("A1")
-            .Value = IIf(myShouldCancel, "Partial c", "C") & "atalogue of " & Args
+            .Value = IIf(blnPartial, "Partial c", "C") & "atalogue of " & Args
             .Font.Size = 20
         End With
         With xlApp.rows(1)

@@ -76,6 +76,7 @@ Public Class RunTests
                                                                 WaitForWindow(program)
                                                                 Tool("xdotool", "search --name ^PelvoBex$ key --window %@ Escape")
                                                             End Sub)
+        Assert.Equal("Partial catalogue of " & BigTree.Value, book("Catalogue")(1)(0))
         Assert.InRange(Rows(book("Catalogue")).Count(Function(row) row.ElementAtOrDefault(3) = ".txt"), 0, 19999)
     End Sub
 
