@@ -182,7 +182,8 @@ Partial Public Class Engine
                 End If
                 Dim chklastchar2 As String = Mid(Args, Len(Args), 1)
 
-                If chklastchar2 = Chr(92) Or chklastchar2 = Chr(32) Then
+                ' A drive root such as C:\ keeps its backslash, so it is not read as drive-relative.
+                If (chklastchar2 = Chr(92) And Right(Args, 2) <> ":\") Or chklastchar2 = Chr(32) Then
                     Args = Mid(Args, 1, Len(Args) - 1)
                 End If
 

@@ -65,8 +65,8 @@ Partial Public Class Engine
             If intIndent < 2 Then lngRowFolderIndentFrom = lngRowVirtual
             lngFolderCount = lngFolderCount + 1
             ' Mid from Len + 2 skips the folder and its separator: folder "C:\Data" (7) and
-            ' "C:\Data\a.txt" give "a.txt".
-            FolPathLength = Len(strFolder) + 2
+            ' "C:\Data\a.txt" give "a.txt". A folder that ends in "\", such as "C:\", skips one less.
+            FolPathLength = Len(strFolder) + IIf(Right(strFolder, 1) = "\", 1, 2)
 
             blnAccess = AccessFiles(strFolder)
             If blnAccess = True Then

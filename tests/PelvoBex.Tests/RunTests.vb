@@ -45,6 +45,8 @@ Public Class RunTests
         Dim catalogue = Run(Quote(root & "\"))("Catalogue")
         Assert.Equal("Catalogue of " & root, catalogue(1)(0))
         Assert.Equal("c.txt", Rows(catalogue)(1)(1))
+        ' Only one backslash is dropped: under a folder path that still ends in one, names keep their first letter.
+        Assert.Equal("c.txt", Rows(Run(Quote(root & "\\"))("Catalogue"))(1)(1))
     End Sub
 
     <Fact>
