@@ -271,8 +271,8 @@ Partial Public Class Engine
 
     Public Sub Start()
         Try
-            ' Re-entry returns silently; only BreezeEndroutine clears myIsBusy, so further Start
-            ' calls do nothing until it runs.
+            ' Re-entry returns silently while a run is busy; EndFormatting, BreezeEndroutine and a
+            ' failed run clear myIsBusy.
             If myIsBusy Then
                 Exit Sub
             End If
@@ -286,6 +286,7 @@ Partial Public Class Engine
             PLBCode()
             RaiseEvent ProgressChanged(Me)
         Catch ex As Exception
+            myIsBusy = False
             WasError = True
             ErrorMessage = ex.Message
             ' The handler is called inside its own Try so that a handler exception cannot escape

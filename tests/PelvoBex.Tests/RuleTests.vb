@@ -46,6 +46,21 @@ Public Class RuleTests
         Assert.Equal("", joined)
     End Sub
 
+    ' A handler that throws makes the run fail inside Start; a later Start runs again.
+    <Fact>
+    Sub StartReportsAFailureAndCanStartAgain()
+        Dim calls = 0
+        AddHandler Engine.ProgressChanged, Sub(sender)
+                                               calls += 1
+                                               Throw New InvalidOperationException("Stopped.")
+                                           End Sub
+        Engine.Start()
+        Assert.Equal({"True", "Stopped."}, {CStr(Engine.WasError), Engine.ErrorMessage})
+        Dim firstRun = calls
+        Engine.Start()
+        Assert.Equal(2 * firstRun, calls)
+    End Sub
+
     ' Pairs of a value and the text it translates to.
     Private Shared Sub Check(translate As Func(Of Object, Object), ParamArray pairs() As Object)
         For i = 0 To pairs.Length - 1 Step 2
