@@ -152,7 +152,7 @@ Partial Public Class Engine
     Sub ShouldIUpdateForm()
         timTime2 = Now()
         timResult = timTime2 - timTime3
-        If timResult.Duration.Seconds > 1 Then UpdateForm()
+        If timResult.Duration.TotalSeconds > 1 Then UpdateForm()
     End Sub
 
     Sub GetFileAttributes(strCurrentFile, intIndent)

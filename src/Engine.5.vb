@@ -349,7 +349,7 @@ Partial Public Class Engine
             ' the last UpdateForm, which resets timTime3.
             timTime2 = Now
             timResult = timTime2 - timTime3
-            If timResult.Duration.Seconds > 1 Then
+            If timResult.Duration.TotalSeconds > 1 Then
                 UpdateForm()
             End If
         End If

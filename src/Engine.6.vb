@@ -13,7 +13,7 @@ Partial Public Class Engine
         myIsBusy = False
         myShouldCancel = False
         xlApp.DisplayAlerts = False
-        If Not (startstart2 + 1 < startstart) Then
+        If startstart2 + 1 <= startstart Then
             xlApp.activesheet.range(
                                             xlApp.activesheet.columns(startstart2 + 1),
                                             xlApp.activesheet.columns(startstart)

@@ -324,9 +324,9 @@ Partial Public Class Engine
     End Function
 
     Public Sub AddStart(blnCondition, ByRef intstart, intLength)
-        ' The block runs only when both operands are true; when it does, intstart takes the
-        ' running offset startstart and startstart then advances by intLength.
-        If blnCondition And False Then
+        ' When the group is on, intstart takes the running offset startstart and startstart then
+        ' advances by intLength.
+        If blnCondition Then
             intstart = startstart
             startstart = startstart + intLength
         End If
