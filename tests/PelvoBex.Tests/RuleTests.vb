@@ -55,7 +55,8 @@ Public Class RuleTests
                                                Throw New InvalidOperationException("Stopped.")
                                            End Sub
         Engine.Start()
-        Assert.Equal({"True", "Stopped."}, {CStr(Engine.WasError), Engine.ErrorMessage})
+        Assert.True(Engine.WasError)
+        Assert.Equal("Stopped.", Engine.ErrorMessage)
         Dim firstRun = calls
         Engine.Start()
         Assert.Equal(2 * firstRun, calls)
