@@ -36,9 +36,9 @@ Partial Public Class Engine
                         Case "Document"
                             xlApp.activesheet.cells(lngTitle, intCol).Interior.ColorIndex = FolderBackgroundColorIndex(13)
                         Case "Image"
-                            xlApp.activesheet.cells(lngTitle, intCol).Interior.ColorIndex = FolderBackgroundColorIndex(lenPhotoCommon)
+                            xlApp.activesheet.cells(lngTitle, intCol).Interior.ColorIndex = FolderBackgroundColorIndex(12)
                         Case "Media"
-                            xlApp.activesheet.cells(lngTitle, intCol).Interior.ColorIndex = FolderBackgroundColorIndex(lenCalendar)
+                            xlApp.activesheet.cells(lngTitle, intCol).Interior.ColorIndex = FolderBackgroundColorIndex(11)
                         Case "Music"
                             xlApp.activesheet.cells(lngTitle, intCol).Interior.ColorIndex = FolderBackgroundColorIndex(10)
                         Case "Photo"
@@ -54,9 +54,9 @@ Partial Public Class Engine
                         Case "Calendar"
                             xlApp.activesheet.cells(lngTitle, intCol).Interior.ColorIndex = FolderBackgroundColorIndex(14)
                         Case "Communication"
-                            xlApp.activesheet.cells(lngTitle, intCol).Interior.ColorIndex = FolderBackgroundColorIndex(lenPhotoCommon)
+                            xlApp.activesheet.cells(lngTitle, intCol).Interior.ColorIndex = FolderBackgroundColorIndex(12)
                         Case "CommunicationBody"
-                            xlApp.activesheet.cells(lngTitle, intCol).Interior.ColorIndex = FolderBackgroundColorIndex(lenCalendar)
+                            xlApp.activesheet.cells(lngTitle, intCol).Interior.ColorIndex = FolderBackgroundColorIndex(11)
                         Case "ContactCommon"
                             xlApp.activesheet.cells(lngTitle, intCol).Interior.ColorIndex = FolderBackgroundColorIndex(10)
                         Case "ContactLessCommon"

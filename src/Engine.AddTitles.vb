@@ -38,8 +38,8 @@ Partial Public Class Engine
         ' Date-time with empty negative and zero sections. A serial of 0 shows blank rather than
         ' the date Excel gives serial 0, and negative serials are also hidden.
         AddTitle(0, 10, "Created", xlCentre, "dd mmm yyyy hh:mm;;", FontName, FontSize, "Standard")
-        AddTitle(0, lenPhotoCommon, "Last Accessed", xlCentre, "dd mmm yyyy hh:mm;;", FontName, FontSize, "Standard")
-        AddTitle(0, lenCalendar, "Last Written", xlCentre, "dd mmm yyyy hh:mm;;", FontName, FontSize, "Standard")
+        AddTitle(0, 12, "Last Accessed", xlCentre, "dd mmm yyyy hh:mm;;", FontName, FontSize, "Standard")
+        AddTitle(0, 11, "Last Written", xlCentre, "dd mmm yyyy hh:mm;;", FontName, FontSize, "Standard")
         ' Folder uses plain "#,##0" with no empty sections, so unlike Size and Indent a 0 here
         ' shows as 0.
         AddTitle(0, 13, "Folder", xlCentre, "#,##0", FontName, FontSize, "Standard")

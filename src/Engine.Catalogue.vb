@@ -18,7 +18,7 @@ Partial Public Class Engine
             FontSize = 10
 
             'Because I want the Catalogue to be Font size 12 (with no spaces being 13)
-            HeadingsFontSize = lenPhotoCommon
+            HeadingsFontSize = 12
 
             'The background colour that the column headings will be.
             HeadingsBackgroundColorIndex = 8
@@ -34,11 +34,11 @@ Partial Public Class Engine
             FolderBackgroundColorIndex(7) = 46
             FolderBackgroundColorIndex(8) = 34
             FolderBackgroundColorIndex(9) = 35
-            FolderBackgroundColorIndex(10) = lenEmailLessCommon
-            FolderBackgroundColorIndex(lenCalendar) = 19
-            FolderBackgroundColorIndex(lenPhotoCommon) = 20
+            FolderBackgroundColorIndex(10) = 33
+            FolderBackgroundColorIndex(11) = 19
+            FolderBackgroundColorIndex(12) = 20
             FolderBackgroundColorIndex(13) = 15
-            FolderBackgroundColorIndex(14) = lenRecordedTV
+            FolderBackgroundColorIndex(14) = 16
 
             intAddNum = 0
             lngDirectories = 0
@@ -194,7 +194,7 @@ Partial Public Class Engine
                     ' Libraries not listed here are passed on unchanged.
                     If Right(Args, 20) = "Documents.library-ms" Then
                         Args = Environment.GetFolderPath(Environment.SpecialFolder.Personal)
-                    ElseIf Right(Args, lenRecordedTV) = "Music.library-ms" Then
+                    ElseIf Right(Args, 16) = "Music.library-ms" Then
                         Args = Environment.GetFolderPath(Environment.SpecialFolder.MyMusic)
                     ElseIf Right(Args, 19) = "Pictures.library-ms" Then
                         Args = Environment.GetFolderPath(Environment.SpecialFolder.MyPictures)
@@ -295,8 +295,8 @@ Partial Public Class Engine
                             AddSheet2("Run Time Analytics", False, True)
                             shtInputBack.cells(9, 1) = "Number of files examined:"
                             shtInputBack.cells(10, 1) = "Number of folders examined:"
-                            shtInputBack.cells(lenCalendar, 1) = "Time taken:"
-                            shtInputBack.cells(lenPhotoCommon, 1) = "Files Catalogued per second:"
+                            shtInputBack.cells(11, 1) = "Time taken:"
+                            shtInputBack.cells(12, 1) = "Files Catalogued per second:"
                             '- Now, avoid zeroes overwriting the actual answers , or any errors.
 
                             shtInputBack.columns("A:A").ColumnWidth = 30

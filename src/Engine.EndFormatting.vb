@@ -69,7 +69,7 @@ Partial Public Class Engine
         CurrentPath = "Formatting spreadsheet - 03/14"
         RaiseEvent ProgressChanged(Me)
         With xlApp.Rows((lngTitle + 1) & ":" & lngRowActual)
-            .RowHeight = lenPhotoCommon
+            .RowHeight = 12
         End With
         With xlApp.range("A" & lngTitle & ":" & strstartstart & lngRowActual)
             .Activate
@@ -98,8 +98,8 @@ Partial Public Class Engine
         With xlApp.activesheet.cells(1, 6)
             .HorizontalAlignment = xlRight
         End With
-        xlApp.activesheet.cells(1, 6).font.size = lenRecordedTV
-        xlApp.activesheet.cells(1, 7).font.size = lenRecordedTV
+        xlApp.activesheet.cells(1, 6).font.size = 16
+        xlApp.activesheet.cells(1, 7).font.size = 16
         CurrentPath = "Formatting spreadsheet - 05.1/14"
         RaiseEvent ProgressChanged(Me)
         ' Link target is G1 (base path, row locked by $1) plus this row's G, plus B unless D is

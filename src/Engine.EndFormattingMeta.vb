@@ -68,8 +68,8 @@ Partial Public Class Engine
                                 .activesheet.columns(I).wraptext = True
                             End If
 
-                        Case 0.6 To lenPhotoCommon
-                            .activesheet.columns(I).columnwidth = lenPhotoCommon
+                        Case 0.6 To 12
+                            .activesheet.columns(I).columnwidth = 12
                     End Select
 
                 Next

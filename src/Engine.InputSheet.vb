@@ -7,13 +7,13 @@ Partial Public Class Engine
         UpdateForm()
         ' Setting this ends the DoAsyncWork polling loop.
         blnTheEnd = True
-        xlApp.sheets(2).cells(lenCalendar, 2) = Time.ToString
+        xlApp.sheets(2).cells(11, 2) = Time.ToString
         CurrentPath = "Cataloguing completed. Please save the Excel workbook."
         RaiseEvent ProgressChanged(Me)
         xlApp.sheets(2).cells(9, 2) = FileCount
         xlApp.sheets(2).cells(10, 2) = FolderCount
         ' Rounds half up to one decimal place, so 12.34 becomes 12.3 and 12.35 becomes 12.4.
-        xlApp.sheets(2).cells(lenPhotoCommon, 2) = Int(FileRate * 10 + 0.5) / 10
+        xlApp.sheets(2).cells(12, 2) = Int(FileRate * 10 + 0.5) / 10
         xlApp.Sheets(2).Columns("B:B").EntireColumn.AutoFit
         xlApp.WindowState = -4137 'xlNormal
         xlApp.Visible = True

@@ -268,10 +268,9 @@ Partial Public Class Engine
         With Me
             result = .AttLet(att, 1, "R") & .AttLet(att, 2, "H")
             result &= .AttLet(att, 4, "S")
-            ' lenRecordedTV (16) and lenMedia (32) are the FileAttributes Directory and Archive
-            ' bits.
-            result &= .AttLet(att, lenRecordedTV, "D")
-            result &= .AttLet(att, lenMedia, "A")
+            ' 16 and 32 are the FileAttributes Directory and Archive bits.
+            result &= .AttLet(att, 16, "D")
+            result &= .AttLet(att, 32, "A")
             result &= .AttLet(att, 1024, "L")
             result &= .AttLet(att, 2048, "Z")
         End With
