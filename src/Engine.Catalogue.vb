@@ -85,11 +85,11 @@ Partial Public Class Engine
         If chkStandard() Then
 
             AddStart(StandardCommon, startStandardCommon, lenStandardCommon)
-            AddStart(StandardAuthors, startStandardAuthors, 1)
-            AddStart(StandardCategories, startStandardCategories, 1)
-            AddStart(StandardComments, startStandardComments, 1)
-            AddStart(StandardTags, startStandardTags, 1)
-            AddStart(StandardLessCommon, startStandardLessCommon, 2)
+            AddStart(StandardAuthors, startStandardAuthors, lenStandardAuthors)
+            AddStart(StandardCategories, startStandardCategories, lenStandardCategories)
+            AddStart(StandardComments, startStandardComments, lenStandardComments)
+            AddStart(StandardTags, startStandardTags, lenStandardTags)
+            AddStart(StandardLessCommon, startStandardLessCommon, lenStandardLessCommon)
         Else
             ' A startstart of 2 is the value checked after all the AddStart calls. If it is still
             ' 2 there, it and lenStandardCommon are reset to 0.
@@ -100,8 +100,8 @@ Partial Public Class Engine
 
         If chkDocument() Then
 
-            AddStart(DocumentCommon, startDocumentCommon, 10)
-            AddStart(DocumentLessCommon, startDocumentLessCommon, 15)
+            AddStart(DocumentCommon, startDocumentCommon, lenDocumentCommon)
+            AddStart(DocumentLessCommon, startDocumentLessCommon, lenDocumentLessCommon)
 
         End If
 
@@ -111,24 +111,24 @@ Partial Public Class Engine
                 AddStart(PhotoGPS, startPhotoGPS, lenPhotoGPS)
             End If
 
-            AddStart(Image, startImage, 14)
+            AddStart(Image, startImage, lenImage)
 
             AddStart(Media, startMedia, lenMedia)
-            AddStart(Audio, startAudio, 10)
+            AddStart(Audio, startAudio, lenAudio)
             AddStart(Music, startMusic, lenMusic)
-            AddStart(Video, startVideo, 14)
+            AddStart(Video, startVideo, lenVideo)
             AddStart(RecordedTV, startRecordedTV, lenRecordedTV)
 
-            AddStart(Outlook, startOutlook, 5)
+            AddStart(Outlook, startOutlook, lenOutlook)
             AddStart(Communication, startCommunication, lenCommunication)
             AddStart(Calendar, startCalendar, lenCalendar)
-            AddStart(JournalNote, startJournal, 5)
+            AddStart(JournalNote, startJournal, lenJournal)
             ' One flag, JournalNote, controls both the journal block and the note block.
-            AddStart(JournalNote, startNote, 5)
-            AddStart(Task, startTask, 15)
+            AddStart(JournalNote, startNote, lenNote)
+            AddStart(Task, startTask, lenTask)
             AddStart(ContactCommon, startContactCommon, lenContactCommon)
             AddStart(ContactLessCommon, startContactLessCommon, lenContactLessCommon)
-            AddStart(EmailCommon, startEmailCommon, 8)
+            AddStart(EmailCommon, startEmailCommon, lenEmailCommon)
             AddStart(EmailLessCommon, startEmailLessCommon, lenEmailLessCommon)
 
             ' This is taken before the CommunicationBody block is added, so strstartstart2 can end
@@ -153,7 +153,7 @@ Partial Public Class Engine
             ' The array width uses startstart before it is changed to a column index below. ReDim
             ' bounds are inclusive, so this holds 201 rows by MaxCols+1 columns.
             ToAddMetaDataStringMaxCols = startstart
-            ReDim ToAddMetadataString(200, ToAddMetaDataStringMaxCols)
+            ReDim ToAddMetadataString(ToAddMaxRows, ToAddMetaDataStringMaxCols)
 
 
             If startstart = 2 Then
@@ -351,18 +351,19 @@ Partial Public Class Engine
                                 ' the borders.
                                 .Columns("A:B").FormatConditions(1).StopIfTrue = False
                                 .Columns("A:B").FormatConditions.Add(Type:=2, Formula1:="=$B1<>""""")
-                                ' -4131, -4152, -4160 and -4107 are the left, right, top and
-                                ' bottom edges. LineStyle 1 is continuous and Weight 2 is thin.
-                                .Columns("A:B").FormatConditions(2).Borders(-4131).LineStyle = 1
-                                .Columns("A:B").FormatConditions(2).Borders(-4131).Weight = 2
-                                .Columns("A:B").FormatConditions(2).Borders(-4152).LineStyle = 1
-                                .Columns("A:B").FormatConditions(2).Borders(-4152).Weight = 2
-                                .Columns("A:B").FormatConditions(2).Borders(-4160).LineStyle = 1
-                                .Columns("A:B").FormatConditions(2).Borders(-4160).Weight = 2
+                                ' xlLeft, xlRight, xlTop and -4107 (xlBottom) are the left,
+                                ' right, top and bottom edges. LineStyle 1 is continuous and
+                                ' Weight 2 is thin.
+                                .Columns("A:B").FormatConditions(2).Borders(xlLeft).LineStyle = 1
+                                .Columns("A:B").FormatConditions(2).Borders(xlLeft).Weight = 2
+                                .Columns("A:B").FormatConditions(2).Borders(xlRight).LineStyle = 1
+                                .Columns("A:B").FormatConditions(2).Borders(xlRight).Weight = 2
+                                .Columns("A:B").FormatConditions(2).Borders(xlTop).LineStyle = 1
+                                .Columns("A:B").FormatConditions(2).Borders(xlTop).Weight = 2
                                 .Columns("A:B").FormatConditions(2).Borders(-4107).LineStyle = 1
                                 .Columns("A:B").FormatConditions(2).Borders(-4107).Weight = 2
                                 .Columns("A:B").FormatConditions(2).StopIfTrue = False
-                                .Columns("B:B").HorizontalAlignment = -4108
+                                .Columns("B:B").HorizontalAlignment = xlCentre
                             End With
 
                             .activeSheet.cells(1, 1) = "Cataloguing - Please Wait."

@@ -43,7 +43,7 @@ Partial Public Class Engine
             .Font.Bold = True
             .Font.Size = HeadingsFontSize
             .WrapText = True
-            .VerticalAlignment = -4108
+            .VerticalAlignment = xlCentre
         End With
         CurrentPath = "Formatting spreadsheet - 02/14"
         RaiseEvent ProgressChanged(Me)
@@ -109,7 +109,7 @@ Partial Public Class Engine
 
         ' Blue (Excel colours are stored as B*65536 + G*256 + R), single underline.
         xlApp.ActiveSheet.Cells((lngTitle + 1), 3).font.color = 16711680
-        xlApp.ActiveSheet.Cells((lngTitle + 1), 3).font.underline = 2
+        xlApp.ActiveSheet.Cells((lngTitle + 1), 3).font.underline = xlUnderlineStyleSingle
         CurrentPath = "Formatting spreadsheet - 05.2/14"
         RaiseEvent ProgressChanged(Me)
         ' FillDown copies the first row's formula and font down. The relative row references shift
@@ -121,7 +121,7 @@ Partial Public Class Engine
         ' B.
         xlApp.ActiveSheet.Cells((lngTitle + 1), 13).Formula = "=iferror(hyperlink(substitute(substitute(g$1 & g" & lngTitle + 1 & ",""#"",""%23""),"":"",""%3A""),""Open""),"""")"
         xlApp.ActiveSheet.Cells((lngTitle + 1), 13).font.color = 16711680
-        xlApp.ActiveSheet.Cells((lngTitle + 1), 13).font.underline = 2
+        xlApp.ActiveSheet.Cells((lngTitle + 1), 13).font.underline = xlUnderlineStyleSingle
         CurrentPath = "Formatting spreadsheet - 05.4/14"
         RaiseEvent ProgressChanged(Me)
         xlApp.activesheet.range(xlApp.cells(lngTitle + 1, 13), xlApp.cells(lngRowActual, 13)).filldown()

@@ -47,7 +47,7 @@ Partial Public Class Engine
         If isHeading Then
             xlApp.sheets(2).rows(lngRowActual).Interior.Color = 15773696
             xlApp.sheets(2).cells(lngRowActual, 1).font.bold = True
-            xlApp.sheets(2).cells(lngRowActual, 1).font.underline = 2
+            xlApp.sheets(2).cells(lngRowActual, 1).font.underline = xlUnderlineStyleSingle
             lngRowActual = lngRowActual + 1
         Else
             If strValue Then

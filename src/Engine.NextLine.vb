@@ -327,7 +327,7 @@ Partial Public Class Engine
                     End If
                 Next
                 ' ReDim with no Preserve empties the array, so each batch starts with zeroes.
-                ReDim ToAddLong(200, 0)
+                ReDim ToAddLong(ToAddMaxRows, ToAddLongMaxCols)
                 ToAddLongUsed = False
             End If
 
@@ -337,12 +337,12 @@ Partial Public Class Engine
             ' Counters are refreshed before the buffers are cleared. The slot numbering restarts
             ' at 0 either way.
             UpdateForm()
-            ReDim ToAddString(ToAddMaxRows, 6)
-            ReDim ToAddDates(ToAddMaxRows, 2)
-            ReDim ToAddInt(ToAddMaxRows, 1)
+            ReDim ToAddString(ToAddMaxRows, ToAddStringMaxCols)
+            ReDim ToAddDates(ToAddMaxRows, ToAddDatesMaxCols)
+            ReDim ToAddInt(ToAddMaxRows, ToAddIntMaxCols)
             ReDim ToAddMetadataString(ToAddMaxRows, ToAddMetaDataStringMaxCols)
-            ReDim ToAddMetadataDates(ToAddMaxRows, 2)
-            ReDim ToAddMetadataInt(ToAddMaxRows, 1)
+            ReDim ToAddMetadataDates(ToAddMaxRows, ToAddMetaDataDatesMaxCols)
+            ReDim ToAddMetadataInt(ToAddMaxRows, ToAddMetaDataIntMaxCols)
         Else
             ' Between batch writes the display refreshes only when enough time has passed since
             ' the last UpdateForm, which resets timTime3.
