@@ -8,15 +8,13 @@ Imports ADODB
 Partial Public Class Engine
     Public Sub AddTitle(ByVal intBase As Integer, ByVal intCol As Integer, ByVal strTitle As String, ByVal lngHorAlign As Long, _
         ByVal strNumberFormat As String, ByVal strFontName As String, ByVal intFontSize As Integer, ByVal strType As String)
-        Dim xlApp
         ' A zero column is skipped except for "Kind Text", which then lands on intBase itself. Or
         ' evaluates both tests.
         If intCol <> 0 Or strTitle = "Kind Text" Then
             ' intCol is relative to intBase. For example, base 3 and column 2 give sheet column 5.
             intCol = intCol + intBase
-            xlApp = Me.xlApp
-            ' The first pass (blnAddTitles False) writes the headings. The second pass only
-            ' formats the whole column.
+            ' The first pass, from PLBCode (blnAddTitles True), only formats the whole column. The
+            ' second, from EndFormatting (blnAddTitles False), writes the headings.
             If Not blnAddTitles Then
                 ' add column for blank record number divider
                 If xlApp.activesheet.columns(intCol).columnwidth < 0.6 Then
@@ -102,9 +100,6 @@ Partial Public Class Engine
                 xlApp.ActiveSheet.Columns(intCol).Font.Name = strFontName
                 xlApp.ActiveSheet.Columns(intCol).Font.Size = intFontSize
             End If
-
-            ' Only this local reference is dropped. Me.xlApp still holds the application.
-            xlApp = Nothing
 
         End If
 

@@ -160,7 +160,7 @@ Partial Public Class Engine
         RaiseEvent ProgressChanged(Me)
         xlApp.DisplayAlerts = True
         xlApp.Range("B3").Select()
-        xlApp.ActiveSheet.cells(2, 2) = "Catalogued on " & FormatDateTime(Now, CType(DateFormat.GeneralDate, DateFormat))
+        xlApp.ActiveSheet.cells(2, 2) = "Catalogued on " & FormatDateTime(Now, DateFormat.GeneralDate)
 
         CurrentPath = "Formatting spreadsheet - 10/14"
         RaiseEvent ProgressChanged(Me)

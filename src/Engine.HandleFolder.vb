@@ -78,7 +78,7 @@ Partial Public Class Engine
                 ' A path with no backslash, such as "C:", gets one appended so the drive root is
                 ' listed, not the drive's current directory.
                 For Each strFile In My.Computer.FileSystem.GetFiles(strFolder & If(InStr(strFolder, "\") = 0, "\", ""))
-                    strFiles(CInt(lngFileCounter)) = strFile
+                    strFiles(lngFileCounter) = strFile
                     lngFileCounter = lngFileCounter + 1
                     If lngFileCounter = intFileLimit Then
                         intFileLimit = intFileLimit + 5000
@@ -118,7 +118,7 @@ Partial Public Class Engine
 
             ' Groups this folder's file rows and indents them one level below the folder.
             If lngRowFolder <> lngRowVirtual Then
-                xlApp.Rows(lngRowFolder + 0 & ":" & lngRowVirtual - 1).Group
+                xlApp.Rows(lngRowFolder & ":" & lngRowVirtual - 1).Group
                 xlApp.Range(.Cells(lngRowFolder, 2), .Cells(lngRowVirtual, 2)).IndentLevel = intIndent * 2 + 2
             End If
         End With
@@ -142,7 +142,7 @@ Partial Public Class Engine
         End If
         ' After a first-level subtree has been walked, all its rows are grouped together.
         If intIndent = 1 And Not lngRowVirtual = lngRowFolderIndentFrom Then
-            xlApp.Rows(lngRowFolderIndentFrom + 0 & ":" & lngRowVirtual - 1).Group
+            xlApp.Rows(lngRowFolderIndentFrom & ":" & lngRowVirtual - 1).Group
             lngRowFolder = 0
         End If
         If intIndent = 1 And Not lngRowFolder = lngRowActual Then lngRowFolder = 0

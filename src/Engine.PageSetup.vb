@@ -4,7 +4,7 @@ Partial Public Class Engine
 
         xlApp.activesheet.range(strRange).Font.Bold = True
         ' intIndent must be a valid index into FolderBackgroundColorIndex, or the lookup throws.
-        xlApp.activesheet.range(strRange).Interior.ColorIndex = FolderBackgroundColorIndex(CInt(intIndent))
+        xlApp.activesheet.range(strRange).Interior.ColorIndex = FolderBackgroundColorIndex(intIndent)
 
 
     End Sub
