@@ -128,31 +128,31 @@ Partial Public Class Engine
         CurrentPath = "Formatting spreadsheet - 06/14"
         RaiseEvent ProgressChanged(Me)
         ' One slot per indent level, indexed 0 to lngmaxIndent.
-        Dim StringArray(lngmaxIndent) As String
+        Dim strRanges(lngmaxIndent) As String
         CurrentPath = "Formatting spreadsheet - 07/14"
         RaiseEvent ProgressChanged(Me)
         ' RowsToHighlight(I, 2) is the indent level and (I, 1) the row number. Rows are batched
         ' per level as "r:r" entries joined by strExcelListSeparator, e.g. "7:7,12:12". A batch is
-        ' flushed once it passes ToAddMaxRows characters, so it holds at most one entry over that
+        ' flushed once it passes 200 characters, so it holds at most one entry over that
         ' length.
         For I = 1 To lngDirectories
-            Dim MyKey As Integer = RowsToHighlight(I, 2)
-            Dim MyKey2 As Integer = RowsToHighlight(I, 1)
-            If StringArray(MyKey) <> "" Then StringArray(MyKey) &= strExcelListSeparator
-            StringArray(MyKey) &= MyKey2 & ":" & MyKey2
-            Debug.Print(StringArray(MyKey))
-            If Len(StringArray(MyKey)) > ToAddMaxRows Then
-                HighlightRows(StringArray(MyKey), MyKey)
-                StringArray(MyKey) = ""
+            Dim intIndent As Integer = RowsToHighlight(I, 2)
+            Dim intRow As Integer = RowsToHighlight(I, 1)
+            If strRanges(intIndent) <> "" Then strRanges(intIndent) &= strExcelListSeparator
+            strRanges(intIndent) &= intRow & ":" & intRow
+            Debug.Print(strRanges(intIndent))
+            If Len(strRanges(intIndent)) > 200 Then
+                HighlightRows(strRanges(intIndent), intIndent)
+                strRanges(intIndent) = ""
             End If
         Next
         CurrentPath = "Formatting spreadsheet - 08/14"
         RaiseEvent ProgressChanged(Me)
         ' Flushes each level's remaining batch that never reached the length limit.
-        For MyKey As Integer = 0 To lngmaxIndent
-            If Len(StringArray(MyKey)) > 0 Then
-                HighlightRows(StringArray(MyKey), MyKey)
-                StringArray(MyKey) = ""
+        For intIndent As Integer = 0 To lngmaxIndent
+            If Len(strRanges(intIndent)) > 0 Then
+                HighlightRows(strRanges(intIndent), intIndent)
+                strRanges(intIndent) = ""
             End If
         Next
         xlApp.DisplayAlerts = False
