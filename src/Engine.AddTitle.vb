@@ -1,10 +1,3 @@
-Imports System.Data.SqlClient
-Imports System.Data.SqlTypes
-Imports System.IO
-Imports System.Xml
-Imports MSDBNAMESPACE
-Imports ADODB
-
 Partial Public Class Engine
     Public Sub AddTitle(ByVal intBase As Integer, ByVal intCol As Integer, ByVal strTitle As String, ByVal lngHorAlign As Long, _
         ByVal strNumberFormat As String, ByVal strFontName As String, ByVal intFontSize As Integer, ByVal strType As String)

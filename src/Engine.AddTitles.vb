@@ -1,8 +1,3 @@
-Imports System.IO
-Imports System.Text
-Imports System.Linq
-Imports System.Text.RegularExpressions
-
 Partial Public Class Engine
 
 

@@ -1,5 +1,4 @@
 Imports System.Threading
-Imports Microsoft.VisualBasic.FileIO
 
 Partial Public Class Engine
 

@@ -1,8 +1,3 @@
-Imports PelvoBex.Extensions
-Imports System.Runtime.InteropServices
-Imports Microsoft.Office.Interop
-Imports IORoutines = Microsoft.VisualBasic.FileIO
-Imports System.Security.AccessControl
 Partial Public Class Engine
 
     Public Sub EndFormatting()

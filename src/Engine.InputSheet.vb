@@ -1,4 +1,3 @@
-Imports Microsoft.Win32
 Partial Public Class Engine
 
     Private xlApp As Object

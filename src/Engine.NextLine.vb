@@ -1,7 +1,3 @@
-Imports System.IO
-Imports System.Security.Cryptography
-Imports Microsoft.Win32
-
 Partial Public Class Engine
 
 #Region "Translate values to text"
