@@ -6,12 +6,11 @@ Partial Public Class Engine
     Private strstartstart2$
 
 '=================================
-'Форматирование Заголовка
+'Formatting the headings
     Sub EndFormattingMeta1()
    End Sub
     Sub EndFormattingMeta1a(ByVal strText)
-        'strText - заголовок
-        'запуск процедуры
+        'strText is the heading to look for
         If lenStandardCommon > 0 Then
             ' Reports step 10 of 14.
             CurrentPath = "Formatting spreadsheet - 10." & strText & "/14"
@@ -30,23 +29,23 @@ Partial Public Class Engine
         End If
     End Sub
 '=================================
-'Форматирование тела документа
+'Formatting the body of the sheet
     Sub EndFormattingMeta2()
 
-    Dim strTemp$ 'для определения ширины колонки
+    Dim strTemp$ 'the first cells of the columns capped at 30, such as "M1, P1"
 
 	    strTemp = ""
 
         If lenStandardCommon > 0 Then
 
             With xlApp
-                ' ширина служебных колонок
+                ' columns M to strstartstart2 start narrow
                 .activesheet.columns("M:" & strstartstart2).columnwidth = 0.5
 
-                'столбец номер страницы
+                'then fit their contents
                 .ActiveSheet.Columns("M:" & strstartstart2).AutoFit
 
-                'цикл по столбцам
+                'loop over the columns
                 For I = 13 To startstart2
 
                     ' Widths over 30 are capped at 30 and widths from 0.6 to 12 become 12. Widths
@@ -55,7 +54,6 @@ Partial Public Class Engine
                         Case Is > 30
                             .activesheet.columns(I).columnwidth = 30
 
-                            'строка H:HH для funcSTOBJECT
                             If strTemp <> "" Then strTemp = strTemp & ", "
                             strTemp = strTemp & ColumnABC(I) & "1"
 
@@ -73,8 +71,6 @@ Partial Public Class Engine
                     End Select
 
                 Next
-
-                'строка H:HH для funcSTOBJECT
 
                 If Len(strTemp) > 0 Then strTemp = ""
 

@@ -14,7 +14,7 @@ Partial Public Class Engine
         ' Rounds half up to one decimal place, so 12.34 becomes 12.3 and 12.35 becomes 12.4.
         xlApp.sheets(2).cells(12, 2) = Int(FileRate * 10 + 0.5) / 10
         xlApp.Sheets(2).Columns("B:B").EntireColumn.AutoFit
-        xlApp.WindowState = -4137 'xlNormal
+        xlApp.WindowState = -4137 'xlMaximized
         xlApp.Visible = True
         xlApp.Application.Dialogs(5).Show
     End Sub
