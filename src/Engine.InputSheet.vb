@@ -37,7 +37,7 @@ Partial Public Class Engine
     End Sub
 
 
-    Public Sub AddSheet2(ByVal strName As String, ByVal strValue As Boolean, Optional ByVal isHeading As Boolean = False)
+    Public Sub AddSheet2(ByVal strName As String, ByVal blnValue As Boolean, Optional ByVal isHeading As Boolean = False)
         ' A heading leaves a blank row above and below itself. Settings rows follow with no gap.
         If isHeading Then
             lngRowActual = lngRowActual + 1
@@ -49,7 +49,7 @@ Partial Public Class Engine
             xlApp.sheets(2).cells(lngRowActual, 1).font.underline = xlUnderlineStyleSingle
             lngRowActual = lngRowActual + 1
         Else
-            If strValue Then
+            If blnValue Then
                 xlApp.sheets(2).cells(lngRowActual, 2) = "Yes"
             Else
                 xlApp.sheets(2).cells(lngRowActual, 2) = "No"
@@ -59,13 +59,13 @@ Partial Public Class Engine
         lngRowActual = lngRowActual + 1
     End Sub
 
-    Public Function ColumnABC(ByVal intString As Long)
-        If intString >= 1 And intString <= 26 Then
-            Return Chr(64 + intString)
+    Public Function ColumnABC(ByVal lngColumn As Long)
+        If lngColumn >= 1 And lngColumn <= 26 Then
+            Return Chr(64 + lngColumn)
         Else
             ' Int floors the floating-point quotient, giving the first letter. For example, 27
             ' gives "AA" and 52 gives "AZ". This holds through 702, which gives "ZZ".
-            Return Chr(64 + Int((intString - 1) / 26)) + Chr(65 + (intString - 1) Mod 26)
+            Return Chr(64 + Int((lngColumn - 1) / 26)) + Chr(65 + (lngColumn - 1) Mod 26)
         End If
     End Function
 End Class
